@@ -1,0 +1,62 @@
+' Drives the served site over HTTP as a browser does: it keeps cookies, follows redirects, and a form post
+' sends back the page's hidden fields, text boxes, text areas and checked choices. test.sh sets WELNEFEN_URL
+' (the served copy) and WELNEFEN_DB (its database file).
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Class Browser
+    Public Shared ReadOnly Root As New Uri(Environment.GetEnvironmentVariable("WELNEFEN_URL"))
+    Public ReadOnly Cookies As New CookieContainer
+    Private ReadOnly Client As HttpClient
+    Public Page As String
+    Public Address As Uri
+
+    Public Sub New()
+        Client = New HttpClient(New HttpClientHandler With {.CookieContainer = Cookies}) With {.BaseAddress = Root}
+    End Sub
+
+    Public Function Open(Path As String) As String
+        Return Send(New HttpRequestMessage(HttpMethod.Get, Path))
+    End Function
+
+    ' Posts the last page's form with the given "name=value" fields set on top of what it holds.
+    Public Function Submit(ParamArray Fields() As String) As String
+        Dim Values As New Dictionary(Of String, String)
+        For Each Tag As Match In Regex.Matches(Page, "<input [^>]*>")
+            Dim Name = Attr(Tag.Value, "name"), Kind = Attr(Tag.Value, "type")
+            If Name <> "" AndAlso (Kind = "hidden" OrElse Kind = "text" OrElse Tag.Value.Contains("checked")) Then Values(Name) = Attr(Tag.Value, "value")
+        Next
+        For Each Area As Match In Regex.Matches(Page, "<textarea [^>]*name=""([^""]+)""[^>]*>([^<]*)</textarea>")
+            Values(Area.Groups(1).Value) = WebUtility.HtmlDecode(Area.Groups(2).Value.TrimStart(ChrW(10)))
+        Next
+        For Each Field In Fields
+            Values(Field.Split("="c)(0)) = Field.Substring(Field.IndexOf("="c) + 1)
+        Next
+        Return Send(New HttpRequestMessage(HttpMethod.Post, Address) With {.Content = New FormUrlEncodedContent(Values)})
+    End Function
+
+    Private Function Send(Request As HttpRequestMessage) As String
+        Dim Response = Client.Send(Request)
+        Address = Response.RequestMessage.RequestUri
+        Page = Response.Content.ReadAsStringAsync().Result
+        Assert.True(Response.IsSuccessStatusCode, Page)
+        Return Page
+    End Function
+
+    Private Shared Function Attr(Tag As String, Name As String) As String
+        Dim Found = Regex.Match(Tag, " " & Name & "=""([^""]*)""")
+        Return WebUtility.HtmlDecode(Found.Groups(1).Value)
+    End Function
+
+    ' Runs SQL on the served copy's database with Debian's sqlite3 and gives back what it prints.
+    Public Shared Function Sql(Text As String) As String
+        Dim Run = Process.Start(New ProcessStartInfo("sqlite3", {Environment.GetEnvironmentVariable("WELNEFEN_DB"), Text}) With {.RedirectStandardOutput = True})
+        Dim Output = Run.StandardOutput.ReadToEnd()
+        Run.WaitForExit()
+        Return Output.Trim()
+    End Function
+
+    ' A new board straight in the database, with the schema's default templates; gives its AdminBoardId.
+    Public Shared Function NewBoard(AdminId As String, Optional PageSize As Integer = 10) As String
+        Return Sql($"INSERT INTO AdminInfor (AdminId, AdminPwd, AdminSiteName, AdminEmail, AdminPageSize, AdminSiteDate) VALUES ('{AdminId}', 'pw', 'Site {AdminId}', '{AdminId}@localhost', {PageSize}, '2026-12-16'); SELECT last_insert_rowid();")
+    End Function
+End Class
