@@ -34,6 +34,21 @@ Public Class Browser
         Return Send(New HttpRequestMessage(HttpMethod.Post, Address) With {.Content = New FormUrlEncodedContent(Values)})
     End Function
 
+    ' Posts back as a click on the first link named Text after the first place that shows After.
+    Public Function PostBack(After As String, Text As String) As String
+        Dim Link = Regex.Match(WebUtility.HtmlDecode(Page.Substring(Page.IndexOf(After))), "__doPostBack\('([^']*)','([^']*)'\)""[^>]*>" & Text & "<")
+        Assert.True(Link.Success, Text & " after " & After)
+        Return Submit("__EVENTTARGET=" & Link.Groups(1).Value, "__EVENTARGUMENT=" & Link.Groups(2).Value)
+    End Function
+
+    ' A browser logged in through Admin.aspx.
+    Public Shared Function LogIn(AdminId As String, Password As String) As Browser
+        Dim Admin As New Browser
+        Admin.Open("Admin.aspx")
+        Admin.Submit("TxtAdminId=" & AdminId, "TxtAdminPwd=" & Password, "BtLoginOk=登陆")
+        Return Admin
+    End Function
+
     Private Function Send(Request As HttpRequestMessage) As String
         Dim Response = Client.Send(Request)
         Address = Response.RequestMessage.RequestUri
