@@ -46,7 +46,7 @@ Public Class AdminMain
         If Not IsNothing(Request.Cookies("UserType")) Then
             StrId = Request.Cookies("UserType").Value
         Else
-            Response.Redirect("Admin_login.aspx")
+            Response.Redirect("Admin.aspx")
             Response.End()
 
         End If
@@ -90,13 +90,13 @@ Public Class AdminMain
                     If Request.Cookies("WELNEFEN").Value = CDbl(1) Then
                         GetGd()
                     Else
-                        Response.Write("对不起，你目前没有权利执行该操作，请先以超级管理员的身份<a href=admin_login.aspx>登陆</a>系统！")
+                        Response.Write("对不起，你目前没有权利执行该操作，请先以超级管理员的身份<a href=Admin.aspx>登陆</a>系统！")
                     End If
                 Case "Mail"
                     If Request.Cookies("WELNEFEN").Value = CDbl(1) Then
                         PnMail.Visible = True
                     Else
-                        Response.Write("对不起，你目前没有权利执行该操作，请先以超级管理员的身份<a href=admin_login.aspx>登陆</a>系统！")
+                        Response.Write("对不起，你目前没有权利执行该操作，请先以超级管理员的身份<a href=Admin.aspx>登陆</a>系统！")
                     End If
                 Case "UpDate"
                     Response.Redirect("http://www.vendor.example/bbs/")
@@ -271,7 +271,7 @@ Public Class AdminMain
     Public Sub SendMail(ByVal TheMail As String)
         Dim Mail As New System.Web.Mail.MailMessage
 
-        Mail.From = "BK留言簿邮件系统<www.vendor.example>"
+        Mail.From = "BK留言簿邮件系统<mail@vendor.example>"
         Mail.To = "BK留言簿用户<" & TheMail & ">"
 
         Dim MidLanguage As String = BodyFormat.SelectedItem.Text
@@ -286,7 +286,7 @@ Public Class AdminMain
         Mail.Priority = System.Web.Mail.MailPriority.High
         Mail.Subject = Subject.Text
         Mail.Body = Content.Text
-        System.Web.Mail.SmtpMail.SmtpServer = ""
+        System.Web.Mail.SmtpMail.SmtpServer = System.Configuration.ConfigurationSettings.AppSettings.Get("SmtpServer")
         System.Web.Mail.SmtpMail.Send(Mail)
     End Sub
     Private Sub Imagebutton1_Click(ByVal sender As System.Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles Imagebutton1.Click

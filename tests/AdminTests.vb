@@ -43,18 +43,16 @@ Public Class AdminTests
 
     <Fact>
     Public Sub TheSuperAdminPagesAndUpdatesTheBoards()
-        For Board = 1 To 11
-            Browser.NewBoard("grid" & Board)
-        Next
+        Dim Boards = Browser.TwoPagesOfBoards()
         Dim Admin = Browser.LogIn("admin", "admin")
-        Assert.Contains(">grid1<", Admin.Page)
+        Assert.Contains($">{Boards(0)}<", Admin.Page)
         Dim Second = Admin.PostBack("DgSuper", "2")
-        Assert.Contains(">grid11<", Second)
-        Assert.DoesNotContain(">grid1<", Second)
+        Assert.Contains($">{Boards(10)}<", Second)
+        Assert.DoesNotContain($">{Boards(0)}<", Second)
 
         Admin.Open("Admin.aspx")
-        Admin.PostBack(">grid1<", "编辑")
-        Admin.PostBack(">grid1<", "更新")
-        Assert.Equal("0", Browser.Sql("SELECT COUNT(*) FROM AdminInfor WHERE AdminId = 'grid1'"))
+        Admin.PostBack($">{Boards(0)}<", "编辑")
+        Admin.PostBack($">{Boards(0)}<", "更新")
+        Assert.Equal("0", Browser.Sql($"SELECT COUNT(*) FROM AdminInfor WHERE AdminId = '{Boards(0)}'"))
     End Sub
 End Class

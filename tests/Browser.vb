@@ -34,11 +34,12 @@ Public Class Browser
         Return Send(New HttpRequestMessage(HttpMethod.Post, Address) With {.Content = New FormUrlEncodedContent(Values)})
     End Function
 
-    ' Posts back as a click on the first link named Text after the first place that shows After.
-    Public Function PostBack(After As String, Text As String) As String
+    ' Posts back as a click on the first link named Text after the first place that shows After,
+    ' with the given fields set as in Submit.
+    Public Function PostBack(After As String, Text As String, ParamArray Fields() As String) As String
         Dim Link = Regex.Match(WebUtility.HtmlDecode(Page.Substring(Page.IndexOf(After))), "__doPostBack\('([^']*)','([^']*)'\)""[^>]*>" & Text & "<")
         Assert.True(Link.Success, Text & " after " & After)
-        Return Submit("__EVENTTARGET=" & Link.Groups(1).Value, "__EVENTARGUMENT=" & Link.Groups(2).Value)
+        Return Submit(Fields.Append("__EVENTTARGET=" & Link.Groups(1).Value).Append("__EVENTARGUMENT=" & Link.Groups(2).Value).ToArray())
     End Function
 
     ' A browser logged in through Admin.aspx.
@@ -73,5 +74,14 @@ Public Class Browser
     ' A new board straight in the database, with the schema's default templates; gives its AdminBoardId.
     Public Shared Function NewBoard(AdminId As String, Optional PageSize As Integer = 10) As String
         Return Sql($"INSERT INTO AdminInfor (AdminId, AdminPwd, AdminSiteName, AdminEmail, AdminPageSize, AdminSiteDate) VALUES ('{AdminId}', 'pw', 'Site {AdminId}', '{AdminId}@localhost', {PageSize}, '2026-12-16'); SELECT last_insert_rowid();")
+    End Function
+
+    ' Makes sure the super admin's grid has a second page (more than ten boards besides the site's own,
+    ' at least twelve); gives their ids in the grid's order.
+    Public Shared Function TwoPagesOfBoards() As String()
+        For Board = 1 To 12
+            NewBoard("grid" & Guid.NewGuid().ToString("N").Substring(0, 8))
+        Next
+        Return Sql("SELECT AdminId FROM AdminInfor WHERE AdminType = 0").Split(ChrW(10))
     End Function
 End Class
