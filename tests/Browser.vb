@@ -1,6 +1,6 @@
 ' Drives the served site over HTTP as a browser does: it keeps cookies, follows redirects, and a form post
 ' sends back the page's hidden fields, text boxes, text areas and checked choices. test.sh sets WELNEFEN_URL
-' (the served copy) and WELNEFEN_DB (its database file).
+' (the served copy), WELNEFEN_DB (its database file) and WELNEFEN_MAIL (what its SMTP server received).
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class Browser
