@@ -44,7 +44,7 @@
 <asp:BoundColumn DataField="AdminSiteName" HeaderText="站点名称" />
 <asp:BoundColumn DataField="AdminSiteUrl" HeaderText="站点地址" />
 <asp:BoundColumn DataField="AdminEmail" HeaderText="管理邮箱" />
-<asp:EditCommandColumn EditText="编辑" UpdateText="更新" CancelText="取消" />
+<asp:EditCommandColumn EditText="编辑" UpdateText="删除" CancelText="取消" />
 </Columns>
 </asp:DataGrid>
 </asp:Panel>

@@ -54,14 +54,14 @@ Public Class admin
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '在此处放置用户代码以初始化页面
-        If Not IsNothing(Request.Cookies("UserType")) Then
-            LbAdminHead.Text = "<table><tr><td class=gbtitle align=center height=21><B><A href=http://www.guestbook.example>BK留言簿(www.guestbook.example)管理</A>：[" & Request.Cookies("UserType").Value & "]</B></td></tr><tr><td><a href=index.aspx?Id=" & Request.Cookies("UserType").Value & "><font color=blue>处理帖子</font></a></td></tr></table>"
+        If Not IsNothing(Session("UserType")) Then
+            LbAdminHead.Text = "<table><tr><td class=gbtitle align=center height=21><B><A href=http://www.guestbook.example>BK留言簿(www.guestbook.example)管理</A>：[" & Session("UserType") & "]</B></td></tr><tr><td><a href=index.aspx?Id=" & Session("UserType") & "><font color=blue>处理帖子</font></a></td></tr></table>"
             PnLogin.Visible = False
             PnAdmin.Visible = True
             If Not IsPostBack Then
-                GiveInfor(Request.Cookies("UserType").Value)
+                GiveInfor(Session("UserType"))
             End If
-            If Request.Cookies("WELNEFEN").Value = 1 Then
+            If Session("WELNEFEN") = 1 Then
                 GetGd()
             End If
         End If
@@ -80,10 +80,12 @@ Public Class admin
         If Not MyDataReader.Read() Then
             Response.Write("<font color=red>管理ID或者管理密码错误！请重试！</font>")
             MyDataReader.Close()
+            MyCmd.Connection.Close()
+            MyCmd.Dispose()
         Else
             ArType = MyDataReader("AdminType")
-            Response.Cookies("WELNEFEN").Value = ArType
-            Response.Cookies("UserType").Value = StrId
+            Session("WELNEFEN") = ArType
+            Session("UserType") = StrId
             MyDataReader.Close()
             MyCmd.Connection.Close()
             MyCmd.Dispose()
@@ -98,10 +100,10 @@ Public Class admin
         MyDataReader.Read()
         PnLogin.Visible = False
         PnAdmin.Visible = True
-        TxtAdminEmail.Text = MyDataReader("AdminEmail")
-        TxtSiteName.Text = MyDataReader("AdminSiteName")
+        TxtAdminEmail.Text = Server.HtmlDecode(MyDataReader("AdminEmail"))
+        TxtSiteName.Text = Server.HtmlDecode(MyDataReader("AdminSiteName"))
         TxtSiteUrl.Text = MyDataReader("AdminSiteUrl")
-        TxtSiteInfor.Text = MyDataReader("AdminSiteInfor")
+        TxtSiteInfor.Text = Server.HtmlDecode(MyDataReader("AdminSiteInfor"))
         TxtPageSize.Text = MyDataReader("AdminPageSize")
         TxtNote.Text = Trim(MyDataReader("AdminSiteNote")) & " "
         TxtTopHtml.Text = Trim(MyDataReader("AdminSiteTop")) & " "
@@ -117,6 +119,7 @@ Public Class admin
     Private Sub BtOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtOk.Click
         Dim StrPwd, StrEmail, StrSiteInfor, StrSiteName, StrSiteUrl, StrTopHtml, StrBtmHtml, StrNote As String
         Dim NumPageSize As Short
+        If Not Page.IsValid Then Exit Sub
         StrPwd = Trim(TPwd.Text)
         StrEmail = TxtRe(TxtAdminEmail.Text)
         StrSiteName = TxtRe(TxtSiteName.Text)
@@ -127,7 +130,7 @@ Public Class admin
         StrTopHtml = Trim(TxtTopHtml.Text)
         StrBtmHtml = Trim(TxtBtmHtml.Text)
         If NumPageSize = 0 Then NumPageSize = 10
-        If Left(StrSiteUrl, 7) <> "HTTP://" And Left(StrSiteUrl, 7) <> "Http://" And Left(StrSiteUrl, 7) <> "http://" Then
+        If LCase(Left(StrSiteUrl, 7)) <> "http://" And LCase(Left(StrSiteUrl, 8)) <> "https://" Then
             StrSiteUrl = "HTTP://" & StrSiteUrl
         End If
         If TPwd.Text = "" Then
@@ -165,7 +168,7 @@ Public Class admin
         MyCmd.Parameters.AddWithValue("?", StrTopHtml)
         MyCmd.Parameters.AddWithValue("?", StrBtmHtml)
         MyCmd.Parameters.AddWithValue("?", StrNote)
-        MyCmd.Parameters.AddWithValue("?", Request.Cookies("UserType").Value)
+        MyCmd.Parameters.AddWithValue("?", Session("UserType"))
         MyCmd.ExecuteNonQuery()
         MyCmd.Connection.Close()
         MyCmd.Dispose()
@@ -182,6 +185,7 @@ Public Class admin
         myDataAdapter.Fill(myDataSet, "AdminTable")
         DgSuper.DataSource = myDataSet.Tables("AdminTable")
         DgSuper.DataBind()
+        MyCmd.Connection.Close()
         MyCmd.Dispose()
     End Sub
 
@@ -198,6 +202,8 @@ Public Class admin
         Dim MyCmd As OleDbCommand = MidForm.AddCmd(SqlTxt)
         MyCmd.Parameters.AddWithValue("?", DgSuper.DataKeys(e.Item.ItemIndex))
         MyCmd.ExecuteNonQuery()
+        MyCmd.Connection.Close()
+        MyCmd.Dispose()
     End Sub
     Sub PageChange(ByVal sender As Object, ByVal e As DataGridPageChangedEventArgs)
         DgSuper.CurrentPageIndex = e.NewPageIndex

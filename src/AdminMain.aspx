@@ -25,7 +25,7 @@
  <asp:RequiredFieldValidator id="RequiredFieldValidator4" runat="server" ControlToValidate="TxtSiteName" ErrorMessage="请填写站点名称">*</asp:RequiredFieldValidator></td></tr>
 <tr><td>站点地址：</td><td><asp:TextBox id="TxtSiteUrl" runat="server" />
  <asp:RequiredFieldValidator id="RequiredFieldValidator5" runat="server" ControlToValidate="TxtSiteUrl" ErrorMessage="请填写站点地址">*</asp:RequiredFieldValidator>
- <asp:RegularExpressionValidator id="ReUrl" runat="server" ControlToValidate="TxtSiteUrl" ValidationExpression="(http://)?[\w\-]+(\.[\w\-]+)*(:\d+)?(/\S*)?" ErrorMessage="站点地址的格式不对">*</asp:RegularExpressionValidator></td></tr>
+ <asp:RegularExpressionValidator id="ReUrl" runat="server" ControlToValidate="TxtSiteUrl" ValidationExpression="([Hh][Tt][Tt][Pp][Ss]?://)?[\w\-]+(\.[\w\-]+)*(:\d+)?(/\S*)?" ErrorMessage="站点地址的格式不对">*</asp:RegularExpressionValidator></td></tr>
 <tr><td>站点简介：</td><td><asp:TextBox id="TxtSiteInfor" runat="server" TextMode="MultiLine" />
  <asp:RequiredFieldValidator id="RequiredFieldValidator6" runat="server" ControlToValidate="TxtSiteInfor" ErrorMessage="请填写站点简介">*</asp:RequiredFieldValidator></td></tr>
 <tr><td>每页条数：</td><td><asp:TextBox id="TxtPageSize" runat="server" />

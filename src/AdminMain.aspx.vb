@@ -42,9 +42,9 @@ Public Class AdminMain
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        '记录登陆者身份的cookie存在，否定跳转到登陆窗口
-        If Not IsNothing(Request.Cookies("UserType")) Then
-            StrId = Request.Cookies("UserType").Value
+        '记录登陆者身份的Session存在，否定跳转到登陆窗口
+        If Not IsNothing(Session("UserType")) Then
+            StrId = Session("UserType")
         Else
             Response.Redirect("Admin.aspx")
             Response.End()
@@ -87,13 +87,13 @@ Public Class AdminMain
                     Cmd.Dispose()
                     PnStyle.Visible = True
                 Case "Site"
-                    If Request.Cookies("WELNEFEN").Value = CDbl(1) Then
+                    If Session("WELNEFEN") = CDbl(1) Then
                         GetGd()
                     Else
                         Response.Write("对不起，你目前没有权利执行该操作，请先以超级管理员的身份<a href=Admin.aspx>登陆</a>系统！")
                     End If
                 Case "Mail"
-                    If Request.Cookies("WELNEFEN").Value = CDbl(1) Then
+                    If Session("WELNEFEN") = CDbl(1) Then
                         PnMail.Visible = True
                     Else
                         Response.Write("对不起，你目前没有权利执行该操作，请先以超级管理员的身份<a href=Admin.aspx>登陆</a>系统！")
@@ -114,6 +114,7 @@ Public Class AdminMain
     ''' <param name="e"></param>
     ''' <remarks>修改当前登陆管理员的密码、邮箱、站点信息、每页条数和公告</remarks>
     Private Sub BtOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtOk.Click
+        If Not Page.IsValid Then Exit Sub
         Dim InPwd As String = TxtRe(TPwd.Text)
         Dim InEmail As String = TxtRe(TxtAdminEmail.Text)
         Dim InSiteName As String = TxtRe(TxtSiteName.Text)
@@ -127,9 +128,9 @@ Public Class AdminMain
         End If
 
         If TPwd.Text = "" Then
-            SqlTxt = "Update AdminInfor set AdminSiteName='" & InSiteName & "',AdminSiteUrl='" & InUrl & "',AdminEmail='" & InEmail & "',AdminSiteInfor='" & InInfor & "',AdminPageSize= " & InPageSize & ",AdminSiteNote='" & InNote & "' Where AdminId ='" & Replace(Request.Cookies("UserType").Value, "'", "''") & "'"
+            SqlTxt = "Update AdminInfor set AdminSiteName='" & InSiteName & "',AdminSiteUrl='" & InUrl & "',AdminEmail='" & InEmail & "',AdminSiteInfor='" & InInfor & "',AdminPageSize= " & InPageSize & ",AdminSiteNote='" & InNote & "' Where AdminId ='" & Replace(Session("UserType"), "'", "''") & "'"
         Else
-            SqlTxt = "Update AdminInfor set AdminPwd='" & InPwd & "',AdminSiteName='" & InSiteName & "',AdminSiteUrl='" & InUrl & "',AdminEmail='" & InEmail & "',AdminSiteInfor='" & InInfor & "',AdminPageSize= " & InPageSize & ",AdminSiteNote='" & InNote & "' Where AdminId ='" & Replace(Request.Cookies("UserType").Value, "'", "''") & "'"
+            SqlTxt = "Update AdminInfor set AdminPwd='" & InPwd & "',AdminSiteName='" & InSiteName & "',AdminSiteUrl='" & InUrl & "',AdminEmail='" & InEmail & "',AdminSiteInfor='" & InInfor & "',AdminPageSize= " & InPageSize & ",AdminSiteNote='" & InNote & "' Where AdminId ='" & Replace(Session("UserType"), "'", "''") & "'"
         End If
 
         Dim Cmd As OleDbCommand = MidForm.AddCmd(SqlTxt)
@@ -159,8 +160,9 @@ Public Class AdminMain
         Dim InTop As String = TxtRe(TxtTopHtml.Text) & " "
         Dim InBody As String = TxtRe(TxtBody.Text) & " "
         Dim InBtm As String = TxtRe(TxtBtmHtml.Text) & " "
-        SqlTxt = "Update AdminInfor set AdminSiteTop='" & InTop & "',AdminSiteBody='" & InBody & "',AdminSiteButtom='" & InBtm & "'"
+        SqlTxt = "Update AdminInfor set AdminSiteTop='" & InTop & "',AdminSiteBody='" & InBody & "',AdminSiteButtom='" & InBtm & "' Where AdminId=?"
         Dim Cmd As OleDbCommand = MidForm.AddCmd(SqlTxt)
+        Cmd.Parameters.AddWithValue("?", StrId)
         Cmd.ExecuteNonQuery()
         Cmd.Connection.Close()
         Cmd.Dispose()
@@ -184,6 +186,7 @@ Public Class AdminMain
         My.Fill(Ds, "AdminTable")
         DgSuper.DataSource = Ds.Tables("AdminTable")
         DgSuper.DataBind()
+        Cmd.Connection.Close()
         Cmd.Dispose()
     End Sub
     ''' <summary>
@@ -219,6 +222,8 @@ Public Class AdminMain
         SqlTxt = "Update AdminInfor Set AdminPwd='" & InPwd & "',AdminSiteName='" & SiteName & "',AdminSiteUrl='" & SiteUrl & "' Where AdminId='" & Replace(DgSuper.DataKeys(e.Item.ItemIndex), "'", "''") & "'"
         Dim Cmd As OleDbCommand = MidForm.AddCmd(SqlTxt)
         Cmd.ExecuteNonQuery()
+        Cmd.Connection.Close()
+        Cmd.Dispose()
         Response.Write("成功修改！")
 
     End Sub
@@ -244,6 +249,8 @@ Public Class AdminMain
         SqlTxt = "Delete * From TxtInfor Where TxtBoardId=" & Boardid
         Cmd.CommandText = SqlTxt
         Cmd.ExecuteNonQuery()
+        Cmd.Connection.Close()
+        Cmd.Dispose()
         DgSuper.EditItemIndex = -1
         GetGd()
     End Sub
@@ -290,6 +297,7 @@ Public Class AdminMain
         System.Web.Mail.SmtpMail.Send(Mail)
     End Sub
     Private Sub Imagebutton1_Click(ByVal sender As System.Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles Imagebutton1.Click
+        If Not Page.IsValid Then Exit Sub
 
         If Trim(ToMail.Text) <> "" Then
             MailToWho = ToMail.Text
@@ -306,7 +314,7 @@ Public Class AdminMain
             Dim MidRd As OleDbDataReader = Cmd.ExecuteReader
             While MidRd.Read
                 MailToWho = MidRd(0)
-                SendMail(MailToWho)
+                If MailToWho <> "" Then SendMail(MailToWho)
             End While
             MidRd.Close()
             Cmd.Connection.Close()

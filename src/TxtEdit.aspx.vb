@@ -21,13 +21,13 @@ Public Class TxtEdit
         Act = Request.QueryString("act")
         TxtId = Val(Request.QueryString("TxtId"))
         If Act <> "Modify" And Act <> "Del" Then Exit Sub
-        '只有发帖人（UserName 记着他的帖子时间）和本版管理员（UserType）可以修改、删除，与首页显示链接的条件相同
+        '只有发帖人（UserName 记着他的帖子时间）和本版管理员（Session 里的 UserType）可以修改、删除，与首页显示链接的条件相同
         SqlTxt = "Select * From TxtInfor Inner Join AdminInfor On TxtBoardId = AdminBoardId Where TxtId = ?"
         Dim Cmd As OleDb.OleDbCommand = MidForm.AddCmd(SqlTxt)
         Cmd.Parameters.AddWithValue("?", TxtId)
         Dim Dr As OleDb.OleDbDataReader = Cmd.ExecuteReader
         Dim Allowed As Boolean = Dr.Read()
-        If Allowed Then Allowed = CookieIs("UserName", Dr("TxtDate")) Or CookieIs("UserType", Dr("AdminId"))
+        If Allowed Then Allowed = CookieIs("UserName", Dr("TxtDate")) Or Session("UserType") = Dr("AdminId")
         If Allowed And Act = "Modify" And Not IsPostBack Then
             TxtWriter.Text = Dr("TxtWriter")
             TxtUserEmail.Text = Dr("TxtUserEmail")

@@ -27,6 +27,7 @@ Public Class WebForm2
         Dim AdminId As String, AdminPwd As String, AdminSiteUrl As String, RegDate As Date
         Dim AdminEmail As String, AdminSiteName As String, AdminSiteInfor As String
         Dim mydata As New WebForm1, sqlcmd As OleDb.OleDbCommand, sqlcon As OleDb.OleDbConnection
+        If Not Page.IsValid Then Exit Sub
         sqlcon = mydata.SqlCon
         mydata.Dispose()
         '先把所有内容处理完毕，出错的数据检测
@@ -38,7 +39,7 @@ Public Class WebForm2
         AdminSiteInfor = TxtRe(TxtSiteInfor.Text)
 
         '把判断放在数据库操作过程之前,可以节省资源
-        If Not Left(AdminSiteUrl, 7) = "HTTP://" And Not Left(AdminSiteUrl, 7) = "Http://" And Not Left(AdminSiteUrl, 7) = "http://" Then
+        If Not LCase(Left(AdminSiteUrl, 7)) = "http://" And Not LCase(Left(AdminSiteUrl, 8)) = "https://" Then
             AdminSiteUrl = "HTTP://" & AdminSiteUrl
         End If
 
@@ -81,7 +82,7 @@ Public Class WebForm2
     End Sub
 
     Function TxtRe(ByVal MidStr As String)
-        MidStr = Server.HtmlEncode(Trim(Replace(MidStr, "'", "''")))
+        MidStr = Server.HtmlEncode(Trim(MidStr))
         Return MidStr
     End Function
 End Class

@@ -63,6 +63,8 @@ Public Class WebForm1
         Dr = Cmd.ExecuteReader
         If Dr.Read = False Then
             StrAdminId = ""
+            Dr.Close()
+            Cmd.Connection.Close()
             Response.Redirect("index.aspx")
             Response.End()
         End If
@@ -95,8 +97,8 @@ Public Class WebForm1
             Id = Request.Cookies("UserName").Value
         End If
         Dim UserType As String
-        If IsNothing(Request.Cookies("UserType")) = False Then
-            UserType = Request.Cookies("UserType").Value
+        If IsNothing(Session("UserType")) = False Then
+            UserType = Session("UserType")
         End If
 
         Dim Con As System.Data.OleDb.OleDbConnection = SqlCon()
@@ -111,6 +113,7 @@ Public Class WebForm1
         If TxtKey <> "" Then ada.SelectCommand.Parameters.AddWithValue("TxtKey", "%" & TxtKey & "%")
         Dim dst As New System.Data.DataSet()
         ada.Fill(dst, "TxtInfor")
+        Con.Close()
         Dim dt As System.Data.DataTable = dst.Tables("TxtInfor")
         Dim dv As System.Data.DataView = New System.Data.DataView(dt)
         Dim dv3 As System.Data.DataView = New System.Data.DataView(dt)
@@ -122,10 +125,10 @@ Public Class WebForm1
         Else
             TotalPageNum = (dv.Count + PageSize - 1) \ PageSize '页数
         End If
-        If Request.QueryString("page") = "" Then
+        If Val(Request.QueryString("page")) < 1 Then
             CurrentPage = 1
         Else
-            CurrentPage = Request.QueryString("page")
+            CurrentPage = Val(Request.QueryString("page"))
         End If
         Dim FirstPage, PrePage, NextPage, LastPage As String '首页,上一页,下一页,尾页
         If CurrentPage > 1 Then

@@ -21,6 +21,8 @@ Public Class AdminMainTests
         Assert.Contains("value=""Site modify""", Admin.Open("AdminMain.aspx?act=Modify"))
         Assert.Contains("成功修改", Admin.Submit("TxtSiteName=Modified", "BtOk=修改"))
         Assert.Contains("Modified", New Browser().Open("index.aspx?Id=modify"))
+        Admin.Open("AdminMain.aspx?act=Modify")
+        Assert.Contains("请填写每页条数", Admin.Submit("TxtPageSize=", "BtOk=修改"))
     End Sub
 
     <Fact>
@@ -31,6 +33,7 @@ Public Class AdminMainTests
         Assert.Contains("$AdminSiteName$", Top)
         Admin.Submit("TxtTopHtml=<p>Styled</p>" & WebUtility.HtmlDecode(Top), "BtStyle=修改")
         Assert.Matches("<p>Styled</p>\s*<h2>.*Site style", New Browser().Open("index.aspx?Id=style"))
+        Assert.DoesNotContain("Styled", New Browser().Open("index.aspx"))
     End Sub
 
     <Fact>
@@ -55,7 +58,7 @@ Public Class AdminMainTests
     End Sub
 
     <Fact>
-    Public Sub MailGoesToOneAddressOrEveryBoardAdmin()
+    Public Sub MailGoesToOneAddressOrEveryBoardAdminOrWriter()
         Browser.NewBoard("mailto")
         Assert.Contains("没有权利", Browser.LogIn("mailto", "pw").Open("AdminMain.aspx?act=Mail"))
 
@@ -63,8 +66,11 @@ Public Class AdminMainTests
         Admin.Open("AdminMain.aspx?act=Mail")
         Admin.Submit("ToMail=one@localhost", "Subject=For one", "Content=Hello one", "Imagebutton1.x=1", "Imagebutton1.y=1")
         Admin.Submit("ToMail=", "MailClass=Siter", "BodyFormat=Text", "Subject=For every board", "Content=Hello all", "Imagebutton1.x=1", "Imagebutton1.y=1")
+        Browser.Sql("INSERT INTO TxtInfor (TxtBoardId, TxtContent) VALUES (1, 'no address'); INSERT INTO TxtInfor (TxtBoardId, TxtContent, TxtUserEmail) VALUES (1, 'an address', 'writer@localhost')")
+        Admin.Submit("ToMail=", "MailClass=Writer", "BodyFormat=Text", "Subject=For every writer", "Content=Hello writers", "Imagebutton1.x=1", "Imagebutton1.y=1")
         Dim Received = IO.File.ReadAllText(Environment.GetEnvironmentVariable("WELNEFEN_MAIL"))
         Assert.Matches("<one@localhost>'\s+b'Subject: For one'", Received)
         Assert.Matches("<mailto@localhost>'\s+b'Subject: For every board'\s+b'Content-Type: text/plain", Received)
+        Assert.Matches("<writer@localhost>'\s+b'Subject: For every writer'", Received)
     End Sub
 End Class

@@ -17,6 +17,12 @@ Public Class AdminTests
             "TxtSiteUrl=http://other.example", "TxtSiteInfor=about", "TxtAdminEmail=other@localhost", "BtOk=申请")
         Assert.Contains("<font color=red>你选择的管理Id已经有人注册了！</font>", Page)
         Assert.Equal("1", Browser.Sql("SELECT COUNT(*) FROM AdminInfor WHERE AdminId = 'newboard'"))
+
+        Visitor.Open("UserReg.aspx")
+        Page = Visitor.Submit("TxtAdminId=typo", "TxtAdminPwd=pw", "TxtAdminPwd1=wp", "TxtSiteName=Typo",
+            "TxtSiteUrl=typo.example", "TxtSiteInfor=about", "TxtAdminEmail=typo@localhost", "BtOk=申请")
+        Assert.Contains("两次输入的密码不一致", Page)
+        Assert.Equal("0", Browser.Sql("SELECT COUNT(*) FROM AdminInfor WHERE AdminId = 'typo'"))
     End Sub
 
     <Fact>
@@ -28,21 +34,22 @@ Public Class AdminTests
 
         Dim Admin = Browser.LogIn("login", "pw")
         Assert.Contains("value=""Site login""", Admin.Page)
-        Assert.Equal("login", Admin.Cookies.GetCookies(Browser.Root)("UserType").Value)
+        Assert.Contains("管理</A>：[login]", Admin.Page)
     End Sub
 
     <Fact>
     Public Sub SavesOwnSettings()
         Browser.NewBoard("settings")
         Dim Admin = Browser.LogIn("settings", "pw")
-        Admin.Submit("TxtSiteName=Renamed", "TxtSiteUrl=renamed.example", "TxtPageSize=0", "TPwd=secret", "TxtAdminPwd1=secret", "BtOk=修改")
+        Admin.Submit("TxtSiteName=Renamed & co", "TxtSiteUrl=renamed.example", "TxtPageSize=0", "TPwd=secret", "TxtAdminPwd1=secret", "BtOk=修改")
         Assert.Equal("HTTP://renamed.example|10", Browser.Sql("SELECT AdminSiteUrl || '|' || AdminPageSize FROM AdminInfor WHERE AdminId = 'settings'"))
-        Assert.Contains("Renamed", New Browser().Open("index.aspx?Id=settings"))
-        Assert.Contains("value=""Renamed""", Browser.LogIn("settings", "secret").Page)
+        Assert.Contains("Renamed &amp; co", New Browser().Open("index.aspx?Id=settings"))
+        Assert.Contains("两次输入的密码不一致", Admin.Submit("TPwd=typo", "TxtAdminPwd1=otpy", "BtOk=修改"))
+        Assert.Contains("value=""Renamed &amp; co""", Browser.LogIn("settings", "secret").Page)
     End Sub
 
     <Fact>
-    Public Sub TheSuperAdminPagesAndUpdatesTheBoards()
+    Public Sub TheSuperAdminPagesAndDeletesTheBoards()
         Dim Boards = Browser.TwoPagesOfBoards()
         Dim Admin = Browser.LogIn("admin", "admin")
         Assert.Contains($">{Boards(0)}<", Admin.Page)
@@ -52,7 +59,7 @@ Public Class AdminTests
 
         Admin.Open("Admin.aspx")
         Admin.PostBack($">{Boards(0)}<", "编辑")
-        Admin.PostBack($">{Boards(0)}<", "更新")
+        Admin.PostBack($">{Boards(0)}<", "删除")
         Assert.Equal("0", Browser.Sql($"SELECT COUNT(*) FROM AdminInfor WHERE AdminId = '{Boards(0)}'"))
     End Sub
 End Class

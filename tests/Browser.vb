@@ -71,9 +71,10 @@ Public Class Browser
         Return Output.Trim()
     End Function
 
-    ' A new board straight in the database, with the schema's default templates; gives its AdminBoardId.
+    ' A new board straight in the database, as registration leaves it with the schema's default templates; gives
+    ' its AdminBoardId.
     Public Shared Function NewBoard(AdminId As String, Optional PageSize As Integer = 10) As String
-        Return Sql($"INSERT INTO AdminInfor (AdminId, AdminPwd, AdminSiteName, AdminEmail, AdminPageSize, AdminSiteDate) VALUES ('{AdminId}', 'pw', 'Site {AdminId}', '{AdminId}@localhost', {PageSize}, '2026-12-16'); SELECT last_insert_rowid();")
+        Return Sql($"INSERT INTO AdminInfor (AdminId, AdminPwd, AdminSiteName, AdminSiteUrl, AdminEmail, AdminSiteInfor, AdminPageSize, AdminSiteDate) VALUES ('{AdminId}', 'pw', 'Site {AdminId}', 'http://{AdminId}.example', '{AdminId}@localhost', 'About {AdminId}', {PageSize}, '2026-12-16'); SELECT last_insert_rowid();")
     End Function
 
     ' Makes sure the super admin's grid has a second page (more than ten boards besides the site's own,
