@@ -173,7 +173,7 @@ Public Class admin
         MyCmd.Connection.Close()
         MyCmd.Dispose()
         Response.Write("<font color=red>成功修改！</font><br>")
-        Response.Redirect("Admin.aspx")
+        GiveInfor(Session("UserType"))
 
     End Sub
     Sub GetGd()
