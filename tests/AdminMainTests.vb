@@ -1,4 +1,4 @@
-' Jobs 6 to 10: AdminMain.aspx, the admin main page, after a login through Admin.aspx.
+' AdminMain.aspx, the admin main page, after a login through Admin.aspx.
 Public Class AdminMainTests
 
     <Fact>

@@ -1,4 +1,4 @@
-' Jobs 2 to 5: UserReg.aspx registers a board; Admin.aspx logs in, saves own settings, and shows the
+' UserReg.aspx registers a board; Admin.aspx logs in, saves own settings, and shows the
 ' super admin's grid of boards.
 Public Class AdminTests
 

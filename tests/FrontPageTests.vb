@@ -1,4 +1,4 @@
-' Job 1: index.aspx shows a board.
+' index.aspx shows a board.
 Public Class FrontPageTests
 
     <Fact>

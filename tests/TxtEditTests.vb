@@ -1,4 +1,4 @@
-' Job 11: TxtEdit.aspx writes, replies to, modifies and deletes the posts that index.aspx links to it.
+' TxtEdit.aspx writes, replies to, modifies and deletes the posts that index.aspx links to it.
 Public Class TxtEditTests
 
     ' Writes a post on the board as the given visitor would: from the board's front page, through the link.
