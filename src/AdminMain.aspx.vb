@@ -87,13 +87,13 @@ Public Class AdminMain
                     Cmd.Dispose()
                     PnStyle.Visible = True
                 Case "Site"
-                    If Session("WELNEFEN") = CDbl(1) Then
+                    If Session("WELNEFEN") = 1 Then
                         GetGd()
                     Else
                         Response.Write("对不起，你目前没有权利执行该操作，请先以超级管理员的身份<a href=Admin.aspx>登陆</a>系统！")
                     End If
                 Case "Mail"
-                    If Session("WELNEFEN") = CDbl(1) Then
+                    If Session("WELNEFEN") = 1 Then
                         PnMail.Visible = True
                     Else
                         Response.Write("对不起，你目前没有权利执行该操作，请先以超级管理员的身份<a href=Admin.aspx>登陆</a>系统！")
@@ -123,8 +123,8 @@ Public Class AdminMain
         Dim InPageSize As Int16 = TxtRe(TxtPageSize.Text)
         Dim InNote As String = TxtRe(TxtNote.Text)
 
-        If InPageSize = CDbl(0) Then
-            InPageSize = CDbl(10)
+        If InPageSize = 0 Then
+            InPageSize = 10
         End If
 
         If TPwd.Text = "" Then
@@ -195,7 +195,7 @@ Public Class AdminMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Public Sub Dg_Edit(ByVal sender As [Object], ByVal e As DataGridCommandEventArgs)
+    Public Sub Dg_Edit(ByVal sender As Object, ByVal e As DataGridCommandEventArgs)
         DgSuper.EditItemIndex = e.Item.ItemIndex
         GetGd()
     End Sub
@@ -205,7 +205,7 @@ Public Class AdminMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Public Sub Dg_Cancel(ByVal sender As [Object], ByVal e As DataGridCommandEventArgs)
+    Public Sub Dg_Cancel(ByVal sender As Object, ByVal e As DataGridCommandEventArgs)
         DgSuper.EditItemIndex = -1
         GetGd()
     End Sub
@@ -215,10 +215,10 @@ Public Class AdminMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Public Sub Dg_Update(ByVal sender As [Object], ByVal e As DataGridCommandEventArgs)
-        Dim InPwd As String = TxtRe(CType(CType(e.Item.Cells(1), TableCell).Controls(0), TextBox).Text)
-        Dim SiteName As String = TxtRe(CType(CType(e.Item.Cells(2), TableCell).Controls(0), TextBox).Text)
-        Dim SiteUrl As String = TxtRe(CType(CType(e.Item.Cells(3), TableCell).Controls(0), TextBox).Text)
+    Public Sub Dg_Update(ByVal sender As Object, ByVal e As DataGridCommandEventArgs)
+        Dim InPwd As String = TxtRe(CType(e.Item.Cells(1).Controls(0), TextBox).Text)
+        Dim SiteName As String = TxtRe(CType(e.Item.Cells(2).Controls(0), TextBox).Text)
+        Dim SiteUrl As String = TxtRe(CType(e.Item.Cells(3).Controls(0), TextBox).Text)
         SqlTxt = "Update AdminInfor Set AdminPwd='" & InPwd & "',AdminSiteName='" & SiteName & "',AdminSiteUrl='" & SiteUrl & "' Where AdminId='" & Replace(DgSuper.DataKeys(e.Item.ItemIndex), "'", "''") & "'"
         Dim Cmd As OleDbCommand = MidForm.AddCmd(SqlTxt)
         Cmd.ExecuteNonQuery()
@@ -233,7 +233,7 @@ Public Class AdminMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Public Sub Dg_Del(ByVal sender As [Object], ByVal e As DataGridCommandEventArgs)
+    Public Sub Dg_Del(ByVal sender As Object, ByVal e As DataGridCommandEventArgs)
         Dim MidStr As String = DgSuper.DataKeys(e.Item.ItemIndex)
         Dim Boardid As Int32
         SqlTxt = "Select AdminBoardId From AdminInfor Where AdminId= '" & Replace(MidStr, "'", "''") & "'"
@@ -261,7 +261,7 @@ Public Class AdminMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Public Sub PageChange(ByVal sender As [Object], ByVal e As DataGridPageChangedEventArgs)
+    Public Sub PageChange(ByVal sender As Object, ByVal e As DataGridPageChangedEventArgs)
         DgSuper.CurrentPageIndex = e.NewPageIndex
         GetGd()
     End Sub
