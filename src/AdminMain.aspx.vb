@@ -181,9 +181,9 @@ Public Class AdminMain
         DgSuper.Visible = True
         SqlTxt = "Select * From AdminInfor Where AdminType = 0"
         Dim Cmd As OleDbCommand = MidForm.AddCmd(SqlTxt)
-        Dim My As New OleDbDataAdapter(Cmd)
+        Dim MyDataAdapter As New OleDbDataAdapter(Cmd)
         Dim Ds As New DataSet
-        My.Fill(Ds, "AdminTable")
+        MyDataAdapter.Fill(Ds, "AdminTable")
         DgSuper.DataSource = Ds.Tables("AdminTable")
         DgSuper.DataBind()
         Cmd.Connection.Close()
@@ -281,8 +281,8 @@ Public Class AdminMain
         Mail.From = "BK留言簿邮件系统<mail@vendor.example>"
         Mail.To = "BK留言簿用户<" & TheMail & ">"
 
-        Dim MidLanguage As String = BodyFormat.SelectedItem.Text
-        Select Case MidLanguage
+        Dim MidFormat As String = BodyFormat.SelectedItem.Text
+        Select Case MidFormat
             Case "Html"
                 Mail.BodyFormat = System.Web.Mail.MailFormat.Html
             Case "Text"
@@ -303,8 +303,8 @@ Public Class AdminMain
             MailToWho = ToMail.Text
             SendMail(MailToWho)
         Else
-            Dim MidLanguage As String = MailClass.SelectedItem.Value
-            Select Case MidLanguage
+            Dim MidClass As String = MailClass.SelectedItem.Value
+            Select Case MidClass
                 Case "Siter"
                     SqlTxt = "Select AdminEmail From AdminInfor"
                 Case "Writer"
