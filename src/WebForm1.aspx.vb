@@ -116,8 +116,8 @@ Public Class WebForm1
         Con.Close()
         Dim dt As System.Data.DataTable = dst.Tables("TxtInfor")
         Dim dv As System.Data.DataView = New System.Data.DataView(dt)
-        Dim dv3 As System.Data.DataView = New System.Data.DataView(dt)
-        Dim i, w, TotalPageNum, CurrentPage, TotalNum As Integer '当前页数
+        Dim dvReTo As System.Data.DataView = New System.Data.DataView(dt)
+        Dim i, w, TotalPageNum, CurrentPage As Integer '当前页数
         dv.RowFilter = "TxtParentId = 0"
         dv.Sort = "TxtId Desc"
         If dv.Count < PageSize Then
@@ -163,11 +163,11 @@ Public Class WebForm1
             Else
                 Txt = "<b>" & dv.Item(i).Item("TxtSubject") & "</b><br>" & dv.Item(i).Item("TxtContent")
             End If
-            dv3.Sort = "TxtDate Desc"
-            dv3.RowFilter = "TxtParentId =" & dv.Item(i).Item("TxtId")
+            dvReTo.Sort = "TxtDate Desc"
+            dvReTo.RowFilter = "TxtParentId =" & dv.Item(i).Item("TxtId")
             ReTo = ""
-            For w = 0 To dv3.Count - 1
-                ReTo = ReTo + ("<img src=img/Re.gif>" & dv3.Item(w).Item("TxtContent") & "<br>")
+            For w = 0 To dvReTo.Count - 1
+                ReTo = ReTo + ("<img src=img/Re.gif>" & dvReTo.Item(w).Item("TxtContent") & "<br>")
             Next
             Dim HtmCodeTxt As String
             HtmCodeTxt = SiteBody '主页显示内容
