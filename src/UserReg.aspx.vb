@@ -24,7 +24,7 @@ Public Class WebForm2
 
     Private Sub BtOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtOk.Click
         '链接我们写好的注册程序,完成我们的操作
-        Dim AdminId As String, AdminPwd As String, AdminSiteUrl As String, RegDate As Date
+        Dim AdminId As String, AdminPwd As String, AdminSiteUrl As String
         Dim AdminEmail As String, AdminSiteName As String, AdminSiteInfor As String
         Dim mydata As New WebForm1, sqlcmd As OleDb.OleDbCommand, sqlcon As OleDb.OleDbConnection
         If Not Page.IsValid Then Exit Sub
@@ -72,9 +72,7 @@ Public Class WebForm2
             '将未完成的Visable关掉，完成的Visiable打开
             PnReg.Visible = False
             LbRegOK.Visible = True
-            Dim TxtBoKUrl As String
-            TxtBoKUrl = Request.Url.ToString()
-            LbRegOK.Text = "<p><center><font color=red>申请已经成功提交，感谢你的支持！以下是你的留言簿地址：</font></center></p><p><center>" & Server.HtmlEncode(Replace(TxtBoKUrl, "UserReg.aspx", "index.aspx") & "?Id=" & AdminId) & "</center></p><a href=index.aspx>点击这里返回</a>"
+            LbRegOK.Text = "<p><center><font color=red>申请已经成功提交，感谢你的支持！以下是你的留言簿地址：</font></center></p><p><center>" & Server.HtmlEncode(Replace(Request.Url.ToString(), "UserReg.aspx", "index.aspx") & "?Id=" & AdminId) & "</center></p><a href=index.aspx>点击这里返回</a>"
         End If
         sqlcon.Close()
         sqlcmd.Dispose()
